@@ -76,6 +76,7 @@ Public Class Install
             pb_progress.Value = position * 100 + 66
         Catch
         End Try
+        UnZip()
         lbl_progress.Text = "Erstelle Verknüpfungen ..."
         Application.DoEvents()
 
