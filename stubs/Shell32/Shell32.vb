@@ -47,7 +47,7 @@ Public Class FolderItems
         Me.Parent = parent
     End Sub
 
-    Public Function Item(Optional index As Object = Nothing) As FolderItem
+    Public Function Item(index As Object) As FolderItem
         Dim itemPath As String = Path.Combine(Parent.Location, CStr(index))
         If File.Exists(itemPath) Then Return New FolderItem(itemPath)
         Return Nothing
@@ -82,7 +82,7 @@ Public Class ShellLinkObject
     ''' <summary>
     ''' Writes the target and whatever else was set into the link file, one "Name=value" a line.
     ''' </summary>
-    Public Sub Save(Optional vWhere As Object = Nothing)
+    Public Sub Save()
         Dim lines As New List(Of String) From {"Path=" & Path}
         If Arguments <> "" Then lines.Add("Arguments=" & Arguments)
         If Description <> "" Then lines.Add("Description=" & Description)
