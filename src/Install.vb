@@ -23,13 +23,21 @@ Public Class Install
     End Sub
 
     Private Sub cmd_install_OnLClick() Handles cmd_install.OnLClick
-        If My.Computer.FileSystem.GetFiles(txt_path.Text).Count <> 0 Then
+        If My.Computer.FileSystem.DirectoryExists(txt_path.Text) AndAlso My.Computer.FileSystem.GetFiles(txt_path.Text).Count <> 0 Then
             If MsgBox("Dieser Pfad enthält bereits Dateien. Wirklich sicher, hier zu installieren?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         End If
         cmd_install.isEnabled = False
+        cmd_folder.isEnabled = False
+        txt_path.ReadOnly = True
         lbl_progress.Text = "Lade Dateiliste ..."
         Application.DoEvents()
-        filelist.AddRange(client.DownloadString(My.Settings.ParentURL & "filelist.txt").Split(CChar(vbLf)))
+        Try
+            My.Computer.FileSystem.CreateDirectory(txt_path.Text)
+            filelist.AddRange(client.DownloadString(My.Settings.ParentURL & "filelist.txt").Split(CChar(vbLf)))
+        Catch ex As Exception
+            InstallFailed(ex.Message)
+            Exit Sub
+        End Try
         lbl_progress.Text = "Dateiliste geladen, starte Download ..."
         Application.DoEvents()
         getNextFile()
@@ -68,7 +76,20 @@ Public Class Install
     Private Sub client_DownloadFileCompleted(ByVal sender As Object,
                                              ByVal e As System.ComponentModel.AsyncCompletedEventArgs) _
                                              Handles client.DownloadFileCompleted
-        getNextFile()
+        If e.Error IsNot Nothing Then
+            InstallFailed(filelist(position).Trim & ": " & e.Error.Message)
+        Else
+            getNextFile()
+        End If
+    End Sub
+
+    Private Sub InstallFailed(message As String)
+        lbl_progress.Text = "Fehler: " & message
+        filelist.Clear()
+        position = -1
+        txt_path.ReadOnly = False
+        cmd_folder.isEnabled = True
+        cmd_install.isEnabled = True
     End Sub
 
     Private Sub fileDownloadComplete()

@@ -88,7 +88,7 @@ Public Class TrapezeImageButton
     End Sub
     Private Sub TrapezeImageButton_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         PictureBox1.Location = New Point(0, 0)
-        PictureBox1.Size = New Size(Me.Size.Height - 0, Me.Size.Width - 0)
+        PictureBox1.Size = New Size(Me.Size.Width - 0, Me.Size.Height - 0)
     End Sub
 
     ''' <summary>
@@ -110,6 +110,7 @@ Public Class TrapezeImageButton
                 PictureBox1.Cursor = Cursors.Default
                 ' Disabling collapses the caption strip and greys only the picture.
                 Me.Label1.Size = New Size(Label1.Width, 0)
+                shown = False
                 Me.TabStop = False
             End If
         End Set

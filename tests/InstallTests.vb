@@ -70,6 +70,35 @@ Public Class InstallTests
         Directory.Delete(folder, True)
     End Sub
 
+    <Fact>
+    Sub InstallIntoNewFolderReportsFailedListAndFileAndCanStartAgain()
+        Dim root As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+        Dim served As String = Directory.CreateDirectory(Path.Combine(root, "served")).FullName
+        File.WriteAllText(Path.Combine(served, "filelist.txt"), "fehlt.txt")
+        Dim port As Integer = FreePort()
+        Dim settings As Object = GetType(Install).Assembly.GetType("ELROREX.SpedV.Client.Install.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        settings("ParentURL") = "http://127.0.0.1:" & port & "/"
+        Using form As New Install()
+            form.Show()
+            form.Controls("txt_path").Text = Path.Combine(root, "neu")
+            Dim tile As TrapezeImageButton = CType(form.Controls("cmd_install"), TrapezeImageButton)
+            Press(tile)
+            Assert.True(PumpUntil(Function() tile.isEnabled AndAlso form.Controls("lbl_progress").Text.StartsWith("Fehler: ")))
+            Assert.True(Directory.Exists(Path.Combine(root, "neu")))
+
+            Using server As Process = Serve(served, port)
+                Try
+                    Press(tile)
+                    Assert.True(PumpUntil(Function() tile.isEnabled AndAlso form.Controls("lbl_progress").Text.StartsWith("Fehler: fehlt.txt: "), 10000))
+                Finally
+                    server.Kill()
+                End Try
+            End Using
+        End Using
+        settings("ParentURL") = "http://127.0.0.1:8000/"
+        Directory.Delete(root, True)
+    End Sub
+
     ''' <summary>
     ''' Job 3 as a user runs it: the built installer in its own process, pointed at the stand-in
     ''' download server, driven with xdotool from an empty folder to the started program.
@@ -83,17 +112,13 @@ Public Class InstallTests
         For Each file As String In Directory.GetFiles(BuildFolder, "*.dll").Concat(Directory.GetFiles(BuildFolder, "ELROREXSpedVClientInstall.exe*"))
             IO.File.Copy(file, Path.Combine(installerFolder, Path.GetFileName(file)))
         Next
-        Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
-        listener.Stop()
+        Dim port As Integer = FreePort()
         Dim config As String = Path.Combine(installerFolder, "ELROREXSpedVClientInstall.exe.config")
         IO.File.WriteAllText(config, IO.File.ReadAllText(config).Replace("http://127.0.0.1:8000/", "http://127.0.0.1:" & port & "/"))
         RemoveRootLinks()
 
-        Using server As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server " & port & " --bind 127.0.0.1 --directory """ & ServedFolder & """") With {.UseShellExecute = False})
+        Using server As Process = Serve(ServedFolder, port)
             Try
-                Assert.True(PumpUntil(Function() Answers("http://127.0.0.1:" & port & "/filelist.txt"), 10000))
                 Using installer As Process = StartInstaller(installerFolder, home)
                     Dim window As String = FindWindow()
                     Dim geometry As String = Run("xdotool", "getwindowgeometry --shell " & window)
@@ -133,6 +158,20 @@ Public Class InstallTests
         start.EnvironmentVariables("MONO_IOMAP") = "all"
         start.EnvironmentVariables("HOME") = home
         Return Process.Start(start)
+    End Function
+
+    Private Shared Function FreePort() As Integer
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        listener.Stop()
+        Return port
+    End Function
+
+    Private Shared Function Serve(folder As String, port As Integer) As Process
+        Dim server As Process = Process.Start(New ProcessStartInfo("python3", "-m http.server " & port & " --bind 127.0.0.1 --directory """ & folder & """") With {.UseShellExecute = False})
+        Assert.True(PumpUntil(Function() Answers("http://127.0.0.1:" & port & "/filelist.txt"), 10000))
+        Return server
     End Function
 
     Private Shared Function FindWindow() As String

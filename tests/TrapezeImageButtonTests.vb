@@ -46,7 +46,19 @@ Public Class TrapezeImageButtonTests
     End Sub
 
     <Fact>
-    Sub HoverFlipsCaptionOpenAndLeavingClosed_OnlyWithDescription()
+    Sub HoverFlipsCaptionOpenAndLeavingClosed_AlsoAfterDisablingWhileOpen_OnlyWithDescription()
+        Raise(picture, "OnMouseEnter", EventArgs.Empty)
+        Assert.True(PumpUntil(Function() caption.Height = 30))
+        Raise(picture, "OnMouseLeave", EventArgs.Empty)
+        Assert.True(PumpUntil(Function() caption.Height = 0))
+
+        Raise(picture, "OnMouseEnter", EventArgs.Empty)
+        PumpUntil(Function() False, 300)
+        tile.isEnabled = False
+        PumpUntil(Function() False, 300)
+        Assert.Equal(0, caption.Height)
+        Raise(picture, "OnMouseLeave", EventArgs.Empty)
+        tile.isEnabled = True
         Raise(picture, "OnMouseEnter", EventArgs.Empty)
         Assert.True(PumpUntil(Function() caption.Height = 30))
         Raise(picture, "OnMouseLeave", EventArgs.Empty)
