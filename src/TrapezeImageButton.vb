@@ -81,7 +81,7 @@ Public Class TrapezeImageButton
     ''' The click is reported only here, one tim_animation interval (150 ms) after the press, once
     ''' the padding is reset, so handlers run after the tile has sprung back.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tim_animation.Tick
+    Private Sub tim_animation_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tim_animation.Tick
         tim_animation.Stop()
         Me.Padding = New System.Windows.Forms.Padding(0)
         RaiseEvent OnLClick()
