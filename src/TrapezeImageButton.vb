@@ -88,7 +88,7 @@ Public Class TrapezeImageButton
     End Sub
     Private Sub TrapezeImageButton_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         PictureBox1.Location = New Point(0, 0)
-        PictureBox1.Size = New Size(Me.Size.Width - 0, Me.Size.Height - 0)
+        PictureBox1.Size = New Size(Me.Size.Width, Me.Size.Height)
     End Sub
 
     ''' <summary>
