@@ -127,7 +127,7 @@ Public Class Install
             Dim linkobj As Shell32.ShellLinkObject
             Dim sDir As String = sLinkFile.Substring(0, sLinkFile.LastIndexOf("\"))
             Dim sFileName As String = sLinkFile.Substring(sLinkFile.LastIndexOf("\") + 1)
-            Dim nFileNo As Int16 = FreeFile()
+            Dim nFileNo As Integer = FreeFile()
 
             FileOpen(nFileNo, sLinkFile, OpenMode.Output)
             FileClose(nFileNo)
