@@ -100,7 +100,7 @@ Public Class InstallTests
     End Sub
 
     ''' <summary>
-    ''' Job 3 as a user runs it: the built installer in its own process, pointed at the stand-in
+    ''' The install as a user runs it: the built installer in its own process, pointed at the stand-in
     ''' download server, driven with xdotool from an empty folder to the started program.
     ''' </summary>
     <Fact>
